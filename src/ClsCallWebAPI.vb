@@ -9,7 +9,7 @@ Public Class ClsCallWebAPI
 #Region "Variables Declare"
     Dim ApplicationType As Integer = 1
     Dim version As String = "2021.1.1.1"
-    Dim ApiLink As String = "https://api.smsgateway.example/"
+    Dim ApiLink As String = If(Environment.GetEnvironmentVariable("SMS_API_LINK"), "https://api.smsgateway.example/")
     Dim AuthenticationKey As String = "AUTHENTICATION_KEY_PLACEHOLDER"
 #End Region
 
