@@ -50,6 +50,7 @@ Public Class ClsCallWebAPI
             ' The response is decoded with the machine's default ANSI code page, not UTF-8.
             _StremR = New System.IO.StreamReader(_HttpWRq.GetResponse.GetResponseStream, System.Text.Encoding.Default)
             _Result = _StremR.ReadToEnd
+            _StremR.Close()
             Return _Result
         Catch ex As Exception
             ' Any failure, including HTTP error statuses from GetResponse, comes out as a plain
@@ -135,9 +136,8 @@ Public Class ClsCallWebAPI
 
             Body = "apiKey=" + URLEncode(apiKey)
             Body = Body & "&requestId=6"
-            ' MobileOTP and SiteLang are appended without URLEncode, so callers must pass
-            ' form-safe text.
-            Body = Body & "&mobileOTP=" & MobileOTP
+            ' SiteLang is appended without URLEncode, so callers must pass form-safe text.
+            Body = Body & "&mobileOTP=" & URLEncode(MobileOTP)
             Body = Body & "&siteLang=" & SiteLang
             Body = Body & "&ipKey=" & GetHash(GenerateKey(apiKey) & IPAddress).ToLower()
 
@@ -190,7 +190,7 @@ Public Class ClsCallWebAPI
 
             Body = "apiKey=" + URLEncode(apiKey)
             Body = Body & "&requestId=6"
-            Body = Body & "&mobileOTP=" & MobileOTP
+            Body = Body & "&mobileOTP=" & URLEncode(MobileOTP)
             Body = Body & "&siteLang=" & SiteLang
             Body = Body & "&OTPNumber=" & Trim(OTPNumber)
             Body = Body & "&ipKey=" & GetHash(GenerateKey(apiKey) & IPAddress).ToLower()

@@ -52,7 +52,7 @@ Public Class FrmLogin
             Me.Cursor = Cursors.AppStarting
             ErrorLog(ex.ToString, "BtnOk_Click", "FrmLogin", 1)
         Finally
-            Me.Cursor = Cursors.AppStarting
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -105,7 +105,7 @@ Public Class FrmLogin
             Me.Cursor = Cursors.AppStarting
             ErrorLog(ex.ToString, "BtnSendVerify_Click", "FrmLogin", 1)
         Finally
-            Me.Cursor = Cursors.AppStarting
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -189,7 +189,7 @@ Public Class FrmLogin
             Me.Cursor = Cursors.AppStarting
             ErrorLog(ex.ToString, "BtnSendVerify_Click", "FrmLogin", 1)
         Finally
-            Me.Cursor = Cursors.AppStarting
+            Me.Cursor = Cursors.Default
         End Try
     End Sub
 
@@ -235,7 +235,7 @@ Public Class FrmLogin
                 PublicVar.LogInUserInfo.AutoLogin = -1
             End If
         Catch ex As Exception
-
+            ErrorLog(ex.ToString, "FrmLogin_Load", "FrmLogin", 1)
         End Try
     End Sub
 

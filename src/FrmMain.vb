@@ -92,7 +92,7 @@ Public Class FrmMain
 
             ' An empty or blank reply throws with the client's error text, and callers log it.
             If Trim(iRes) = "" Then
-                Me.Cursor = Cursors.AppStarting
+                Me.Cursor = Cursors.Default
                 Throw New Exception(myAPICall.ErrorText)
             End If
 

@@ -39,7 +39,7 @@ Public Module PublicVar
 
     ''' <summary>
     ''' Appends a dated entry to ErrorLog.txt beside the program. ErrorType 1 comes from a user's
-    ''' click and is also shown; 2 comes from the timer and is only logged.
+    ''' click or the start and is also shown; 2 comes from the timer and is only logged.
     ''' </summary>
     Public Sub ErrorLog(ByVal ErrorText As String, ByVal ProcedureName As String, ByVal FormName As String, ByVal ErrorType As Integer)
         IO.File.AppendAllText(IO.Path.Combine(Application.StartupPath, "ErrorLog.txt"), Date.Now.ToString("yyyy-MM-dd HH:mm:ss") & " " & FormName & "." & ProcedureName & vbNewLine & ErrorText & vbNewLine & vbNewLine)
