@@ -32,25 +32,25 @@ Public Class ClsCallWebAPI
             ServicePointManager.Expect100Continue = True
 
 
-            Dim _HttpWRq As System.Net.HttpWebRequest
-            Dim _StremR As System.IO.StreamReader
-            Dim _strWritr As System.IO.StreamWriter
+            Dim _Request As System.Net.HttpWebRequest
+            Dim _Reader As System.IO.StreamReader
+            Dim _Writer As System.IO.StreamWriter
             ' ApiLink must end with "/", because the method name is appended directly, for example
             ' "ip.php" becomes ApiLink & "ip.php".
-            _HttpWRq = System.Net.WebRequest.Create(ApiLink & MethodName & "")
-            _HttpWRq.Method = "POST"
-            _HttpWRq.ContentType = "application/x-www-form-urlencoded;charset=utf-8"
+            _Request = System.Net.WebRequest.Create(ApiLink & MethodName & "")
+            _Request.Method = "POST"
+            _Request.ContentType = "application/x-www-form-urlencoded;charset=utf-8"
 
             ' ContentLength counts characters. It matches the bytes written only because the ASCII
             ' writer emits one byte per character, so the body must already be plain ASCII.
-            _HttpWRq.ContentLength = MethodBody.Length
-            _strWritr = New System.IO.StreamWriter(_HttpWRq.GetRequestStream, System.Text.Encoding.ASCII)
-            _strWritr.Write(MethodBody)
-            _strWritr.Close()
+            _Request.ContentLength = MethodBody.Length
+            _Writer = New System.IO.StreamWriter(_Request.GetRequestStream, System.Text.Encoding.ASCII)
+            _Writer.Write(MethodBody)
+            _Writer.Close()
             ' The response is decoded with the machine's default ANSI code page, not UTF-8.
-            _StremR = New System.IO.StreamReader(_HttpWRq.GetResponse.GetResponseStream, System.Text.Encoding.Default)
-            _Result = _StremR.ReadToEnd
-            _StremR.Close()
+            _Reader = New System.IO.StreamReader(_Request.GetResponse.GetResponseStream, System.Text.Encoding.Default)
+            _Result = _Reader.ReadToEnd
+            _Reader.Close()
             Return _Result
         Catch ex As Exception
             ' Any failure, including HTTP error statuses from GetResponse, comes out as a plain
@@ -67,7 +67,7 @@ Public Class ClsCallWebAPI
     ''' </summary>
     Public Function GetVerifyMobileNumber(ByVal apiKey As String, ByVal GetOtpNumber As Integer) As String
         Dim Body As String = String.Empty
-        Dim OTPNumber As String = String.Empty
+        Dim MobileNumbers As String = String.Empty
 
         Dim IPAddress As String
         Dim Note As String
@@ -98,13 +98,13 @@ Public Class ClsCallWebAPI
                 ' Data is read as a JSON object. Each member's value is one number, and the commas
                 ' go between values, never before the first.
                 For Each item In obj("Data")
-                    If Trim(OTPNumber) = "" Then
-                        OTPNumber = OTPNumber & item.value
+                    If Trim(MobileNumbers) = "" Then
+                        MobileNumbers = MobileNumbers & item.value
                     Else
-                        OTPNumber = OTPNumber & "," & item.value
+                        MobileNumbers = MobileNumbers & "," & item.value
                     End If
                 Next
-                Return OTPNumber
+                Return MobileNumbers
             Else
                 IsThereIsError = True
                 ' Any language other than "en" gets the Arabic message.

@@ -201,18 +201,18 @@ Public Class FrmLogin
             End If
             If IO.File.Exists(LogInPath & "Startup.ini") Then
                 Dim ObjUser As New IniFile(LogInPath & "Startup.ini")
-                ' Reads the saved token; T2 is the timer interval and T3 the auto-login flag.
-                Dim T1 As String = DecodeString(ObjUser.ReadValue("info1", "b"), PassToEncrypt)
-                Dim T2 As String = ObjUser.ReadValue("info1", "i")
-                Dim T3 As String = ObjUser.ReadValue("info1", "auto")
-                TxtUserName.Text = T1
-                PublicVar.LogInUserInfo.LogInUserName = T1
-                PublicVar.LogInUserInfo.TimerInterval = T2
+                ' Reads the saved token, timer interval and auto-login flag.
+                Dim LogInUserName As String = DecodeString(ObjUser.ReadValue("info1", "b"), PassToEncrypt)
+                Dim TimerInterval As String = ObjUser.ReadValue("info1", "i")
+                Dim AutoLogin As String = ObjUser.ReadValue("info1", "auto")
+                TxtUserName.Text = LogInUserName
+                PublicVar.LogInUserInfo.LogInUserName = LogInUserName
+                PublicVar.LogInUserInfo.TimerInterval = TimerInterval
                 ' A missing flag gives -1, "1" gives 1, and any other value gives 0.
-                If T3.Trim = "" Then
+                If AutoLogin.Trim = "" Then
                     PublicVar.LogInUserInfo.AutoLogin = -1
                 Else
-                    If T3.Trim = "1" Then
+                    If AutoLogin.Trim = "1" Then
                         PublicVar.LogInUserInfo.AutoLogin = 1
                     Else
                         PublicVar.LogInUserInfo.AutoLogin = 0

@@ -34,14 +34,14 @@ Partial Class FrmMain
         Me.Panel2 = New System.Windows.Forms.Panel()
         Me.BtnCallAPIManual = New System.Windows.Forms.Button()
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
-        Me.Menu = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.TrayMenu = New System.Windows.Forms.ContextMenuStrip(Me.components)
         Me.MnuUpdateIP = New System.Windows.Forms.ToolStripMenuItem()
         Me.ShowApplicationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.MnuExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.Panel1.SuspendLayout()
         Me.Panel2.SuspendLayout()
-        Me.Menu.SuspendLayout()
+        Me.TrayMenu.SuspendLayout()
         Me.SuspendLayout()
         '
         'Timer1
@@ -143,17 +143,17 @@ Partial Class FrmMain
         'NotifyIcon1
         '
         Me.NotifyIcon1.BalloonTipIcon = System.Windows.Forms.ToolTipIcon.Info
-        Me.NotifyIcon1.ContextMenuStrip = Me.Menu
+        Me.NotifyIcon1.ContextMenuStrip = Me.TrayMenu
         Me.NotifyIcon1.Icon = CType(resources.GetObject("NotifyIcon1.Icon"), System.Drawing.Icon)
         Me.NotifyIcon1.Text = "Obsanex.sa"
         Me.NotifyIcon1.Visible = True
         '
-        'Menu
+        'TrayMenu
         '
-        Me.Menu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuUpdateIP, Me.ShowApplicationToolStripMenuItem, Me.ToolStripSeparator1, Me.MnuExit})
-        Me.Menu.Name = "Menu"
-        Me.Menu.Size = New System.Drawing.Size(168, 76)
-        Me.Menu.Text = "Menu"
+        Me.TrayMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuUpdateIP, Me.ShowApplicationToolStripMenuItem, Me.ToolStripSeparator1, Me.MnuExit})
+        Me.TrayMenu.Name = "TrayMenu"
+        Me.TrayMenu.Size = New System.Drawing.Size(168, 76)
+        Me.TrayMenu.Text = "Menu"
         '
         'MnuUpdateIP
         '
@@ -196,7 +196,7 @@ Partial Class FrmMain
         Me.Panel1.ResumeLayout(False)
         Me.Panel1.PerformLayout()
         Me.Panel2.ResumeLayout(False)
-        Me.Menu.ResumeLayout(False)
+        Me.TrayMenu.ResumeLayout(False)
         Me.ResumeLayout(False)
 
     End Sub
@@ -208,7 +208,7 @@ Partial Class FrmMain
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
     Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents NotifyIcon1 As NotifyIcon
-    Friend WithEvents Menu As ContextMenuStrip
+    Friend WithEvents TrayMenu As ContextMenuStrip
     Friend WithEvents MnuUpdateIP As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ShowApplicationToolStripMenuItem As ToolStripMenuItem

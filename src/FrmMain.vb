@@ -2,7 +2,7 @@ Imports System.Net
 Public Class FrmMain
 
     Public LoginForm As Form
-    Dim Interval As Integer = 0
+    Dim ElapsedTicks As Integer = 0
     Private Sub FrmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' A stored interval that is not numeric falls back to 15 timer ticks.
@@ -52,14 +52,14 @@ Public Class FrmMain
             ' Timer1 ticks every 60000 ms. With "15" the counter runs 0 to 15, so the call is made
             ' every 16th tick, about every 16 minutes. Text that Val reads as 0 calls on every
             ' tick.
-            If Interval >= Val(TxtInterval.Text) Then
+            If ElapsedTicks >= Val(TxtInterval.Text) Then
                 ' The counter resets before the call, so a failed call still waits a full cycle
                 ' before the next try.
-                Interval = 0
+                ElapsedTicks = 0
                 CallAPI()
 
             Else
-                Interval += 1
+                ElapsedTicks += 1
             End If
 
         Catch ex As Exception
@@ -73,7 +73,7 @@ Public Class FrmMain
             Dim myAPICall As ClsCallWebAPI
             Dim host As IPHostEntry
             Dim machineName As String
-            Dim methodName1 As String
+            Dim note As String
             Dim ipaddr As String
             machineName = Dns.GetHostName
             host = Dns.GetHostEntry(machineName)
@@ -81,23 +81,23 @@ Public Class FrmMain
             ' First() throws if every address is IPv6 link-local, multicast or site-local.
             ' Otherwise the first remaining address is used, IPv4 or IPv6.
             Dim localIP As String = Dns.GetHostEntry(Dns.GetHostName()).AddressList.Where(Function(a) Not a.IsIPv6LinkLocal AndAlso Not a.IsIPv6Multicast AndAlso Not a.IsIPv6SiteLocal).First().ToString
-            methodName1 = " pc name= " & Environment.MachineName & vbCrLf & " OS= " & Environment.OSVersion.ToString & vbCrLf & "UserDomainName= " & Environment.UserDomainName & vbCrLf & "Login User name= " & Environment.UserName & vbCrLf & " local ip=" & localIP
+            note = " pc name= " & Environment.MachineName & vbCrLf & " OS= " & Environment.OSVersion.ToString & vbCrLf & "UserDomainName= " & Environment.UserDomainName & vbCrLf & "Login User name= " & Environment.UserName & vbCrLf & " local ip=" & localIP
 
             myAPICall = New ClsCallWebAPI
             Application.DoEvents()
-            Dim iRes As String = ""
+            Dim Result As String = ""
             ' The third argument is the user name, then "(OLH)", then the local date as yyyyMMdd.
-            iRes = myAPICall.AddIP(LogInUserInfo.LogInUserName, methodName1, LogInUserInfo.LogInUserName & "(OLH)" & Date.Now.Year.ToString("0000") & Date.Now.Month.ToString("00") & Date.Now.Day.ToString("00"))
+            Result = myAPICall.AddIP(LogInUserInfo.LogInUserName, note, LogInUserInfo.LogInUserName & "(OLH)" & Date.Now.Year.ToString("0000") & Date.Now.Month.ToString("00") & Date.Now.Day.ToString("00"))
             Application.DoEvents()
 
             ' An empty or blank reply throws with the client's error text, and callers log it.
-            If Trim(iRes) = "" Then
+            If Trim(Result) = "" Then
                 Me.Cursor = Cursors.Default
                 Throw New Exception(myAPICall.ErrorText)
             End If
 
             ' Only an exact "ok", after trimming, counts as success.
-            If Trim(iRes) = "ok" Then
+            If Trim(Result) = "ok" Then
                 Return True
             Else
                 Return False
