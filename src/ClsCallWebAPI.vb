@@ -37,7 +37,7 @@ Public Class ClsCallWebAPI
             Dim _Writer As System.IO.StreamWriter
             ' ApiLink must end with "/", because the method name is appended directly, for example
             ' "ip.php" becomes ApiLink & "ip.php".
-            _Request = System.Net.WebRequest.Create(ApiLink & MethodName & "")
+            _Request = System.Net.WebRequest.Create(ApiLink & MethodName)
             _Request.Method = "POST"
             _Request.ContentType = "application/x-www-form-urlencoded;charset=utf-8"
 
@@ -356,9 +356,6 @@ Public Class ClsCallWebAPI
     Private Function GenerateNote() As String
         Dim FinalResult As String
         Try
-            Dim strHostName As String = ""
-            strHostName = System.Net.Dns.GetHostName()
-            Dim iphe As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(strHostName)
             Dim he As IPHostEntry = Dns.GetHostEntry(Dns.GetHostName())
 
             ' Takes the first address that is not IPv6 link-local, multicast or site-local, which

@@ -153,7 +153,7 @@ Public Class FrmLogin
             Me.Hide()
 
             ' ********** Write User Info
-            Dim LogInPath As String = Application.StartupPath.ToString()
+            Dim LogInPath As String = Application.StartupPath
             If Not LogInPath.EndsWith("\") Then
                 LogInPath = LogInPath + "\"
             End If
@@ -195,7 +195,7 @@ Public Class FrmLogin
 
     Private Sub FrmLogin_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
-            Dim LogInPath As String = Application.StartupPath.ToString()
+            Dim LogInPath As String = Application.StartupPath
             If Not LogInPath.EndsWith("\") Then
                 LogInPath = LogInPath + "\"
             End If
@@ -222,7 +222,6 @@ Public Class FrmLogin
                 ' Auto login skips verification, and the main window opens before this form is
                 ' shown.
                 If Not PublicVar.LogInUserInfo.LogInUserName.Trim = "" And PublicVar.LogInUserInfo.AutoLogin = 1 Then
-                    Me.Cursor = Cursors.AppStarting
                     Me.Cursor = Cursors.AppStarting
                     Dim frm As New FrmMain
                     frm.LoginForm = Me

@@ -25,7 +25,7 @@ Public Class FrmMain
 
     Private Sub BtnSaveInterval_Click(sender As Object, e As EventArgs) Handles BtnSaveInterval.Click
         Try
-            Dim AppPath As String = System.Windows.Forms.Application.StartupPath.ToString
+            Dim AppPath As String = System.Windows.Forms.Application.StartupPath
             ' Adds the trailing backslash so the file name is not glued onto the folder name.
             If Not AppPath.EndsWith("\") Then
                 AppPath = AppPath & "\"
@@ -38,7 +38,7 @@ Public Class FrmMain
                 iAutoLogin = 0
             End If
             Ini.WriteValue("info1", "i", TxtInterval.Text)
-            Ini.WriteValue("info1", "auto", CStr(CInt(iAutoLogin)))
+            Ini.WriteValue("info1", "auto", CStr(iAutoLogin))
             ' Tick reads TxtInterval directly, so the new interval applies at once.
             LogInUserInfo.TimerInterval = TxtInterval.Text
             MessageBox.Show("Interval saved successfully")
@@ -74,13 +74,12 @@ Public Class FrmMain
             Dim host As IPHostEntry
             Dim machineName As String
             Dim note As String
-            Dim ipaddr As String
             machineName = Dns.GetHostName
             host = Dns.GetHostEntry(machineName)
 
             ' First() throws if every address is IPv6 link-local, multicast or site-local.
             ' Otherwise the first remaining address is used, IPv4 or IPv6.
-            Dim localIP As String = Dns.GetHostEntry(Dns.GetHostName()).AddressList.Where(Function(a) Not a.IsIPv6LinkLocal AndAlso Not a.IsIPv6Multicast AndAlso Not a.IsIPv6SiteLocal).First().ToString
+            Dim localIP As String = host.AddressList.Where(Function(a) Not a.IsIPv6LinkLocal AndAlso Not a.IsIPv6Multicast AndAlso Not a.IsIPv6SiteLocal).First().ToString
             note = " pc name= " & Environment.MachineName & vbCrLf & " OS= " & Environment.OSVersion.ToString & vbCrLf & "UserDomainName= " & Environment.UserDomainName & vbCrLf & "Login User name= " & Environment.UserName & vbCrLf & " local ip=" & localIP
 
             myAPICall = New ClsCallWebAPI
