@@ -50,7 +50,7 @@ Public Class FrmLogin
             Me.Cursor = Cursors.AppStarting
         Catch ex As Exception
             Me.Cursor = Cursors.AppStarting
-            ErrorLog(ex.ToString, "BtnOk_Click", "FrmLogin", 1)
+            ErrorLog(ex.ToString, "BtnLogin_Click", "FrmLogin", 1)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -103,7 +103,7 @@ Public Class FrmLogin
             Me.Cursor = Cursors.AppStarting
         Catch ex As Exception
             Me.Cursor = Cursors.AppStarting
-            ErrorLog(ex.ToString, "BtnSendVerify_Click", "FrmLogin", 1)
+            ErrorLog(ex.ToString, "BtnSendVerTo_Click", "FrmLogin", 1)
         Finally
             Me.Cursor = Cursors.Default
         End Try
@@ -187,7 +187,7 @@ Public Class FrmLogin
             frm.ShowDialog()
         Catch ex As Exception
             Me.Cursor = Cursors.AppStarting
-            ErrorLog(ex.ToString, "BtnSendVerify_Click", "FrmLogin", 1)
+            ErrorLog(ex.ToString, "BtnSendVerification_Click", "FrmLogin", 1)
         Finally
             Me.Cursor = Cursors.Default
         End Try

@@ -170,7 +170,7 @@ Public Class FrmMain
                 MessageBox.Show("Error when try to update the IP")
             End If
         Catch ex As Exception
-            ErrorLog(ex.ToString, "BtnCallAPIManual_Click", "FrmMain", 1)
+            ErrorLog(ex.ToString, "MnuUpdateIP_Click", "FrmMain", 1)
         End Try
     End Sub
 
